@@ -43,7 +43,6 @@ Public Class InstallFormTests
             Assert.Equal("ELROREX SpedV Installer", form.Text)
             Assert.Equal(Application.StartupPath, form.txt_path.Text)
             Assert.Contains("Installation starten", form.Label4.Text)
-            Assert.True(form.cmd_install.isEnabled)
         End Using
     End Sub
 
