@@ -19,6 +19,11 @@ Public Class Install
     End Sub
 
     Private Sub cmd_install_OnLClick() Handles cmd_install.OnLClick
+        If txt_path.Text.Trim = "" Then
+            MsgBox("Bitte wähle einen Pfad, in den SpedV installiert werden soll.")
+            Exit Sub
+        End If
+        My.Computer.FileSystem.CreateDirectory(txt_path.Text)
         If My.Computer.FileSystem.GetFiles(txt_path.Text).Count = 0 Then
             GoTo StartInstall
         End If
@@ -29,7 +34,13 @@ StartInstall:
         cmd_install.isEnabled = False
         lbl_progress.Text = "Lade Dateiliste ..."
         Application.DoEvents()
-        filelist.AddRange(client.DownloadString(My.Settings.ParentURL + "filelist.txt").Split(Chr(10)))
+        Try
+            filelist.AddRange(client.DownloadString(My.Settings.ParentURL + "filelist.txt").Split(Chr(10)))
+        Catch ex As Net.WebException
+            MsgBox("Fehler beim Laden der Dateiliste: " & ex.Message, MsgBoxStyle.Critical)
+            cmd_install.isEnabled = True
+            Exit Sub
+        End Try
         lbl_progress.Text = "Dateiliste geladen, starte Download ..."
         Application.DoEvents()
         getNextFile()
@@ -64,6 +75,10 @@ StartInstall:
     End Sub
 
     Private Sub client_DownloadFileCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.AsyncCompletedEventArgs) Handles client.DownloadFileCompleted
+        If e.Error IsNot Nothing Then
+            MsgBox("Fehler beim Laden von " & filelist(position).Trim & ": " & e.Error.Message, MsgBoxStyle.Critical)
+            Exit Sub
+        End If
         getNextFile()
     End Sub
 
@@ -151,6 +166,10 @@ StartInstall:
         Dim zipFolder As Shell32.Folder = shellApp.NameSpace(txt_path.Text + "\Telemetry.zip")
         Dim zipItems As Shell32.FolderItems = zipFolder.Items
         targetFolder.CopyHere(zipItems, 4)
+        ' CopyHere unpacks in the background: wait until all the archive's items stand in the folder.
+        Do Until targetFolder.Items.Count >= zipItems.Count
+            Application.DoEvents()
+        Loop
     End Sub
 
 

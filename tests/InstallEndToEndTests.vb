@@ -32,6 +32,21 @@ Public Class InstallEndToEndTests
         Loop
     End Sub
 
+    ' Starts the installer, types the target folder and clicks points of the designed 677 x 436 client area.
+    Private Shared Function StartInstaller(ByVal home As String, ByVal target As String, ByVal points As Integer()()) As Process
+        Dim installer As Process = Start("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ELROREXSpedVClientInstall.exe") & """", home)
+        Dim window As String = Xdotool("search --sync --name ""ELROREX SpedV Installer""").Split(vbLf)(0)
+        Threading.Thread.Sleep(2000)
+        Xdotool("type --delay 20 """ & target & """")
+        Dim size As String() = Xdotool("getwindowgeometry --shell " & window).Split(vbLf)
+        Dim width As Integer = size.Single(Function(line) line.StartsWith("WIDTH=")).Substring(6)
+        Dim height As Integer = size.Single(Function(line) line.StartsWith("HEIGHT=")).Substring(7)
+        For Each point As Integer() In points
+            Xdotool(String.Format("mousemove --window {0} {1} {2} click 1", window, point(0) * width \ 677, point(1) * height \ 436))
+        Next
+        Return installer
+    End Function
+
     Private Shared Function LinkPath(ByVal linkFile As String) As String
         Return File.ReadAllLines(linkFile).Single(Function(line) line.StartsWith("Path="))
     End Function
@@ -40,8 +55,9 @@ Public Class InstallEndToEndTests
     Public Sub InstallDownloadsUnpacksLinksAndStartsSpedV()
         Dim temp As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
         Dim home As String = Directory.CreateDirectory(Path.Combine(temp, "home", "Desktop")).Parent.FullName
-        Dim target As String = Directory.CreateDirectory(Path.Combine(temp, "target")).FullName
+        Dim target As String = Path.Combine(temp, "target")
         Dim serve As String = Path.Combine(temp, "serve")
+        Dim installer As Process = Nothing
         Dim server As Process = Start("bash", String.Format("""{0}"" ""{1}""", Path.Combine(Root, "stubs", "server.sh"), serve))
         Try
             WaitFor(Function()
@@ -54,17 +70,8 @@ Public Class InstallEndToEndTests
             File.AppendAllText(Path.Combine(serve, "filelist.txt"), "../outside.txt" & vbLf)
             File.WriteAllText(Path.Combine(serve, "outside.txt"), "outside")
 
-            Dim installer As Process = Start("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ELROREXSpedVClientInstall.exe") & """", home)
-            Dim window As String = Xdotool("search --sync --name ""ELROREX SpedV Installer""").Split(vbLf)(0)
-            Threading.Thread.Sleep(2000)
-            Xdotool("type --delay 20 """ & target & """")
-            Dim size As String() = Xdotool("getwindowgeometry --shell " & window).Split(vbLf)
-            Dim width As Integer = size.Single(Function(line) line.StartsWith("WIDTH=")).Substring(6)
-            Dim height As Integer = size.Single(Function(line) line.StartsWith("HEIGHT=")).Substring(7)
-            ' Points of the designed 677 x 436 client area: the box cb_desktop_spedV, then cmd_install.
-            For Each point As Integer() In {New Integer() {26, 191}, New Integer() {338, 378}}
-                Xdotool(String.Format("mousemove --window {0} {1} {2} click 1", window, point(0) * width \ 677, point(1) * height \ 436))
-            Next
+            ' Into a folder not made yet: the box cb_desktop_spedV, then cmd_install.
+            installer = StartInstaller(home, target, {New Integer() {26, 191}, New Integer() {338, 378}})
             Assert.True(installer.WaitForExit(120000), "installer still running")
             Assert.Equal(0, installer.ExitCode)
 
@@ -81,7 +88,18 @@ Public Class InstallEndToEndTests
             Assert.Equal("Path=" & target & "\ELROREX SpediVerwaltung.exe", LinkPath(StartMenu & "/ELROREX SpedV.lnk"))
             Assert.Equal("Path=" & telemetry, LinkPath(StartMenu & "/ETS2 Telemetry.lnk"))
             Assert.False(File.Exists("/ETS2 Telemetry.lnk"))
+
+            ' A listed file missing on the server: the installer says so, and neither ends nor starts a program.
+            File.AppendAllText(Path.Combine(serve, "filelist.txt"), "missing.txt" & vbLf)
+            installer = StartInstaller(home, Path.Combine(temp, "second"), {New Integer() {338, 378}})
+            Using message As Process = Start("timeout", "60 xdotool search --sync --name ELROREXSpedVClientInstall")
+                message.WaitForExit()
+                Assert.Equal(0, message.ExitCode)
+            End Using
+            Assert.False(installer.HasExited)
+            Assert.Equal(2, File.ReadAllLines(log).Length)
         Finally
+            If installer IsNot Nothing AndAlso Not installer.HasExited Then installer.Kill()
             server.Kill()
             If Directory.Exists(StartMenu) Then Directory.Delete(StartMenu, True)
             Directory.Delete(temp, True)

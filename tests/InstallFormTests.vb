@@ -97,4 +97,27 @@ Public Class InstallFormTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub EmptyPathOrUnreachableServerShowsAMessageAndKeepsTheButton()
+        Dim folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Dim messages As Integer = 0
+        Try
+            Using form As Install = CreateMainForm()
+                For Each typed As String In {"", folder}
+                    form.txt_path.Text = typed
+                    AnswerDialog(Sub(dialog)
+                                     messages += 1
+                                     dialog.DialogResult = DialogResult.OK
+                                 End Sub)
+                    Click(form.cmd_install, MouseButtons.Left)
+                    Assert.True(form.cmd_install.isEnabled)
+                Next
+                Assert.Equal(2, messages)
+                Assert.Empty(Directory.GetFileSystemEntries(folder))
+            End Using
+        Finally
+            If Directory.Exists(folder) Then Directory.Delete(folder)
+        End Try
+    End Sub
+
 End Class

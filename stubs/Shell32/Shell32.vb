@@ -1,7 +1,8 @@
 ' Stand-in for the Windows shell's COM library Shell32 (Shell, Folder, FolderItems,
 ' FolderItem, ShellLinkObject), which this machine does not have. Only the members the
-' installer calls: folders and .zip files opened through NameSpace, a zip unpacked by
-' CopyHere, and a link whose fields Save writes into the .lnk file as plain lines.
+' installer calls: folders and .zip files opened through NameSpace, items counted, a zip
+' unpacked by CopyHere (at once, where the shell unpacks in the background), and a link
+' whose fields Save writes into the .lnk file as plain lines.
 
 Public Class Shell
 
@@ -47,6 +48,16 @@ Public Class FolderItems
     Friend Sub New(ByVal path As String)
         Me.Path = path
     End Sub
+
+    ' The entries of a folder, or the top-level entries of a .zip.
+    Public ReadOnly Property Count() As Integer
+        Get
+            If Directory.Exists(Path) Then Return Directory.GetFileSystemEntries(Path).Length
+            Using archive As ZipArchive = ZipFile.OpenRead(Path)
+                Return archive.Entries.Select(Function(entry) entry.FullName.Split("/"c)(0)).Distinct().Count()
+            End Using
+        End Get
+    End Property
 
     Public Function Item(ByVal name As String) As FolderItem
         Return New FolderItem(IO.Path.Combine(Path, name))
