@@ -35,7 +35,7 @@ StartInstall:
         lbl_progress.Text = "Lade Dateiliste ..."
         Application.DoEvents()
         Try
-            filelist.AddRange(client.DownloadString(My.Settings.ParentURL + "filelist.txt").Split(Chr(10)))
+            filelist.AddRange(client.DownloadString(My.Settings.ParentURL + "filelist.txt").Split(vbLf))
         Catch ex As Net.WebException
             MsgBox("Fehler beim Laden der Dateiliste: " & ex.Message, MsgBoxStyle.Critical)
             cmd_install.isEnabled = True
